@@ -213,7 +213,7 @@ Public Class Player
             Throw XException.Sender(Me)("Fehler mit folgendem Command:\n'", Buffer, "'\nFehler ", Indicator, ": ", Buf.Result)
 
         Finally
-            DBG("Command: ", Buffer, TAB, TAB, "Result: ", Buf.Result)
+            DBG("Command: ", Buffer, vbTab, vbTab, "Result: ", Buf.Result)
         End Try
     End Function
 
@@ -237,8 +237,10 @@ Public Class Player
 
         ' The track defaults to centered, set you desired balance.
         LeftVolSet(_LeftVolume)
-        ' Stored balance is reapplied because a newly opened device starts centred.
+        ' Stored balance and volume are reapplied because a newly opened device starts centred
+        ' and at full volume.
         RightVolSet(_RightVolume)
+        VolumeSet(_Volume)
     End Sub
 
     ''' <summary>

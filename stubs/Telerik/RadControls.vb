@@ -229,7 +229,7 @@ Namespace Telerik.WinControls.UI
         Public Sub AddRange(Items As Telerik.WinControls.RadItem())
             For Each Item In Items
                 Item.Dock = DockStyle.Right
-                Item.Width = _Owner.Height
+                Item.Width = 28
                 _Owner.Controls.Add(Item)
                 Item.BringToFront()
             Next
