@@ -21,7 +21,9 @@ Public Class AudioPlayer
     End Sub
 
     Private Sub AudioPlayer_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
-        If My.Application.CommandLineArgs.Count > 0 Then Datei_Öffnen(My.Application.CommandLineArgs(0))
+        If My.Application.CommandLineArgs.Count > 0 AndAlso Player.CanPlay(My.Application.CommandLineArgs(0)) Then
+            Datei_Öffnen(My.Application.CommandLineArgs(0))
+        End If
         Parameter.Update_Check()
     End Sub
 

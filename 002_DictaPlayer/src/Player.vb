@@ -106,9 +106,10 @@ Public Class Player
             ' Assigning the same path does nothing. The old file is always closed before a new one
             ' opens, and Nothing or empty only closes.
             If _Current = value Then Return
+            ' A file that fails to open is not kept as the current one.
             If Not String.IsNullOrEmpty(_Current) Then Close()
+            If Not String.IsNullOrEmpty(value) Then Open(value)
             _Current = value
-            If Not String.IsNullOrEmpty(_Current) Then Open(_Current)
         End Set
     End Property
 
