@@ -6,13 +6,11 @@ Imports System.Web.Script.Serialization
 ''' the server accepts as active is saved in My.Settings.
 ''' </summary>
 Public Class Lizenz
-    Public ReadOnly Property Schluessel As String
     Public ReadOnly Property Ergebnis As ProcessOutcome = ProcessOutcome.Indeterminate
     ''' <summary>
     ''' What the server said of the key; 0 while it said nothing.
     ''' </summary>
     Public ReadOnly Property Status As LicenseStatus
-    Public ReadOnly Property Fehler As Exception
 
     ''' <summary>
     ''' With True, checks the saved key.
@@ -22,7 +20,6 @@ Public Class Lizenz
     End Sub
 
     Public Sub New(Schluessel As String)
-        Me.Schluessel = Schluessel
         If String.IsNullOrEmpty(Schluessel) Then
             Ergebnis = ProcessOutcome.LicenseKeyNotPassedError
             Return
@@ -34,7 +31,6 @@ Public Class Lizenz
         Dim Antwort = New WebClientProcessor(My.Settings.LizenzBenutzer, My.Settings.LizenzPasswort).HttpAction(My.Settings.LizenzServer, HttpMethod.Post, Anfrage)
         If Not Antwort.Success Then
             Ergebnis = ProcessOutcome.WebClientError
-            Fehler = Antwort.Exception
             Return
         End If
 
@@ -44,7 +40,6 @@ Public Class Lizenz
             If Werte.ContainsKey("status") Then Status = [Enum].Parse(GetType(LicenseStatus), Werte("status"))
         Catch ex As Exception
             Ergebnis = ProcessOutcome.AdditionalParametersJsonNonParsable
-            Fehler = ex
             Return
         End Try
 
