@@ -13,7 +13,7 @@ Public Class AudioPlayer
     Public Shared AktionString As String() = {"keine Aktion", "Wiedergabe", "Stopp", "Wiedergabe/Stopp", "Sprung vorwärts", "Sprung zurück"}
 
     Private joy As Joystick
-    Private _Gedrückt As Boolean() = New Boolean(3) {}
+    Private _Gedrückt As Boolean()
 
     Private Sub AudioPlayer_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Parameter.Programlizenz = New Lizenz(True)

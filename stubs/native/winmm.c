@@ -251,12 +251,10 @@ static int status(Device *d, char **w, int n, char *ret, unsigned int len)
 /* setaudio A [left|right] volume to N */
 static int setaudio(Device *d, char **w, int n)
 {
-    int *target = NULL, at = 2, err;
+    int *target = &d->volume, at = 2, err;
     long value;
-    if (is(w[at < n ? at : 0], "left") || is(w[at < n ? at : 0], "right"))
+    if (n > at && (is(w[at], "left") || is(w[at], "right")))
         target = is(w[at++], "left") ? &d->left : &d->right;
-    else
-        target = &d->volume;
     if (at + 2 >= n || !is(w[at], "volume") || !is(w[at + 1], "to"))
         return MCIERR_UNRECOGNIZED_KEYWORD;
     if ((err = parse_long(w[at + 2], &value)))
