@@ -115,15 +115,20 @@ Public Class MediaPlayerClass
       Dim Status As Integer = mciSendString(("status " & _MediaAlias & " position"), SB, SB.Capacity, 0)
       If Status <> 0 Then
         'An error occoured.
+        _err = Status
         MessageBox.Show("Fehler beim Lesen von 'Position': " & GetLastErrorMessage())
       End If
-      Return Integer.Parse(SB.ToString)
+      ' After an error the buffer is empty and the position reads as 0.
+      Dim Pos As Integer = 0
+      Integer.TryParse(SB.ToString, Pos)
+      Return Pos
 
     End Get
     Set(value As Integer)
       Dim Status As Integer = mciSendString("seek " & _MediaAlias & " to " & value, Nothing, 0, 0)
       If Status <> 0 Then
         'An error occoured.
+        _err = Status
         MessageBox.Show("Fehler beim Setzen von 'Position'" & GetLastErrorMessage())
       End If
 
@@ -133,6 +138,7 @@ Public Class MediaPlayerClass
       Status = mciSendString("play " & _MediaAlias, Nothing, 0, 0)
       If Status <> 0 Then
         ' An error occoured.
+        _err = Status
         MessageBox.Show("Fehler beim Aufruf von 'Play': " & GetLastErrorMessage())
       End If
     End Set
@@ -264,7 +270,7 @@ Public Class MediaPlayerClass
 
   Public Function GetLastErrorMessage() As String
     Dim sb As New StringBuilder(128)
-    _err = mciGetErrorString(_err, sb, 128)
+    mciGetErrorString(_err, sb, 128)
     Return sb.ToString.Trim
   End Function
 

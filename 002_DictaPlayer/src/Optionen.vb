@@ -76,6 +76,10 @@ Public Class Optionen
 
 
     End Sub
+
+    Private Sub Optionen_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        JoyTimer?.Dispose()
+    End Sub
 #End Region
 
 #Region "Button"
@@ -162,6 +166,8 @@ Public Class Optionen
     End Sub
 
     Private Sub DDL_Gerät_SelectedValueChanged(sender As Object, e As EventArgs) Handles DDL_Gerät.SelectedValueChanged
+        ' Once Load has bound the list and started the timer, joy follows the device chosen.
+        If JoyTimer IsNot Nothing AndAlso DDL_Gerät.SelectedIndex >= 0 Then joy = New Joystick(CType(DDL_Gerät.DataSource, List(Of Joystick.DeviceInfo))(DDL_Gerät.SelectedIndex).ID)
         Buttons_Load()
     End Sub
 #End Region

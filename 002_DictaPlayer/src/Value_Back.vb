@@ -477,7 +477,7 @@ Friend Class Value_Back
     Public Shared Function MinutesToTime(min As Single) As String
         Dim sek As String = min Mod 60
         Dim std As String = CSng((min - sek) / 60) Mod 60
-        Dim shr As String = CSng((min - sek - (std * 60)) / 60) Mod 60
+        Dim shr As String = CSng((min - sek - (std * 60)) / 3600)
         ' Parts are not zero-padded, so 125 gives "0:2:5".
         Dim back As String = (shr) & ":" & std & ":" & sek
         Return back

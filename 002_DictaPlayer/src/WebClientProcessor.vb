@@ -46,7 +46,7 @@ Class WebClientProcessor
 
       Catch ex As Exception
         With _Response
-          If Not _Response Is Nothing And Not _Response.ReturnedString Is Nothing Then
+          If Not _Response Is Nothing And TypeOf ex Is WebException AndAlso CType(ex, WebException).Response IsNot Nothing Then
             _Response.ReturnedString =
           New IO.StreamReader(CType(ex, WebException).Response.GetResponseStream()).ReadToEnd()
           End If

@@ -10,7 +10,7 @@ Public Module modHelpers
    ''' "a\n" matches but "a\\n" does not.
    ''' </summary>
    Public Function CreateUnescapeRegex(Pattern As String) As Regex
-      Return New Regex("(?<=(^|[^\\](\\\\)*))" & Pattern, RegexOptions.Compiled)
+      Return New Regex("(?<=(^|[^\\])(\\\\)*)" & Pattern, RegexOptions.Compiled)
    End Function
 
    ''' <summary>

@@ -18,8 +18,9 @@ Public Class OptionenTests
     End Sub
 
     <Fact>
-    Public Sub LoadsTheSettingsListsThePedalAndFillsTheButtonLists()
+    Public Sub LoadsTheSettingsListsThePedalAndFillsTheButtonListsOfTheDeviceChosen()
         Pedal(2)
+        ZweitesPedal(1)
         Dim F As New Optionen
         F.Show()
         Warten(300)
@@ -36,6 +37,13 @@ Public Class OptionenTests
         ' The live display marks the button held down.
         Assert.Equal(Color.Red, F.LAB_Button2.BackColor)
         Assert.NotEqual(Color.Red, F.LAB_Button1.BackColor)
+
+        ' Choosing the second pedal moves the button lists and the live display to it.
+        F.DDL_Gerät.SelectedIndex = 1
+        Warten(300)
+        Assert.False(F.DDL_Button3_Down.Enabled)
+        Assert.Equal(Color.Red, F.LAB_Button1.BackColor)
+        Assert.NotEqual(Color.Red, F.LAB_Button2.BackColor)
     End Sub
 
     <Fact>

@@ -81,11 +81,11 @@ Public Class WebClientProcessorTests
     End Sub
 
     <Fact>
-    Public Sub AnErrorStatusGivesNoSuccessAndKeepsTheException()
+    Public Sub AnErrorStatusGivesNoSuccessAndKeepsTheExceptionAndTheBody()
         Dim Antwort = New WebClientProcessor("benutzer", "geheim").HttpAction(Adresse & "fehler", HttpMethod.Get)
 
         Assert.False(Antwort.Success)
         Assert.Equal(HttpStatusCode.InternalServerError, CType(CType(Antwort.Exception, WebException).Response, HttpWebResponse).StatusCode)
-        Assert.Null(Antwort.ReturnedString)
+        Assert.Equal("GET|application/json|benutzer|geheim|", Antwort.ReturnedString)
     End Sub
 End Class

@@ -25,6 +25,15 @@ Public Class PlayerTests
             Player.CloseIt()
         End Try
         Assert.Equal("Fehler 263", Mci("status test_mp3 mode"))
+        ' The closed device's position reads as 0, once the error box is closed.
+        Dim Schliessen As New Timer With {.Interval = 200}
+        AddHandler Schliessen.Tick, Sub() Application.OpenForms.OfType(Of Form).LastOrDefault?.Close()
+        Schliessen.Start()
+        Try
+            Assert.Equal(0, Player.Position)
+        Finally
+            Schliessen.Dispose()
+        End Try
     End Sub
 
     <Fact>

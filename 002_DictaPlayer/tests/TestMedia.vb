@@ -46,6 +46,14 @@ Module TestMedia
         Environment.SetEnvironmentVariable("WINMM_JOYSTICK", PedalDatei)
     End Sub
 
+    ''' <summary>
+    ''' Plugs in a second pedal (product ID 815, two buttons) beside the first, with these buttons held down.
+    ''' </summary>
+    Sub ZweitesPedal(ParamArray Pressed As Integer())
+        File.WriteAllText(PedalDatei & "2", "pid=815" & vbLf & "buttons=2" & vbLf & "name=Zweitpedal" & vbLf & "pressed=" & String.Join(" ", Pressed) & vbLf)
+        Environment.SetEnvironmentVariable("WINMM_JOYSTICK", PedalDatei & ":" & PedalDatei & "2")
+    End Sub
+
     Sub KeinPedal()
         Environment.SetEnvironmentVariable("WINMM_JOYSTICK", PedalDatei & ".fehlt")
     End Sub

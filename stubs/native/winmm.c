@@ -5,9 +5,10 @@
  * and the volumes. Errors answer with MCI's error codes. No MM_MCINOTIFY can be posted into
  * Mono's window queue from C, so "notify" is accepted and has no effect.
  *
- * The joystick (a foot pedal) exists only while the file named by WINMM_JOYSTICK exists. It holds
- * lines "pid=N", "buttons=N", "name=TEXT" and "pressed=N N ..." (the buttons held down now,
- * counted from 1); a run presses and releases a button by rewriting it. */
+ * WINMM_JOYSTICK names one file per joystick (a foot pedal), separated by ':'; joystick N is the
+ * Nth file and exists only while that file exists. It holds lines "pid=N", "buttons=N",
+ * "name=TEXT" and "pressed=N N ..." (the buttons held down now, counted from 1); a run presses
+ * and releases a button by rewriting it. */
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
@@ -368,14 +369,34 @@ typedef struct {
     char name[32];
 } Pedal;
 
-/* Reads the pedal's file; 0 when there is no device. */
-static int read_pedal(Pedal *p)
+/* Number of the files that WINMM_JOYSTICK names. */
+static unsigned int pedal_count(void)
 {
-    const char *path = getenv("WINMM_JOYSTICK");
-    char line[256];
+    const char *paths = getenv("WINMM_JOYSTICK");
+    unsigned int n = paths ? 1 : 0;
+    for (; paths && *paths; paths++)
+        n += *paths == ':';
+    return n;
+}
+
+/* Reads pedal id's file; 0 when there is no such device. */
+static int read_pedal(size_t id, Pedal *p)
+{
+    const char *paths = getenv("WINMM_JOYSTICK");
+    char path[4096], line[256];
+    size_t len;
     FILE *f;
     memset(p, 0, sizeof *p);
-    if (!path || !(f = fopen(path, "r")))
+    if (id >= pedal_count())
+        return 0;
+    while (id-- > 0)
+        paths = strchr(paths, ':') + 1;
+    len = strcspn(paths, ":");
+    if (len >= sizeof path)
+        return 0;
+    memcpy(path, paths, len);
+    path[len] = 0;
+    if (!(f = fopen(path, "r")))
         return 0;
     while (fgets(line, sizeof line, f)) {
         line[strcspn(line, "\r\n")] = 0;
@@ -401,14 +422,13 @@ static int read_pedal(Pedal *p)
 
 unsigned int joyGetNumDevs(void)
 {
-    Pedal p;
-    return read_pedal(&p) ? 1 : 0;
+    return pedal_count();
 }
 
 unsigned int joyGetDevCapsA(size_t id, JOYCAPSA *caps, unsigned int size)
 {
     Pedal p;
-    if (id != 0 || !caps || size < sizeof *caps || !read_pedal(&p))
+    if (!caps || size < sizeof *caps || !read_pedal(id, &p))
         return JOYERR_PARMS;
     memset(caps, 0, sizeof *caps);
     caps->wPid = (unsigned short)p.pid;
@@ -422,7 +442,7 @@ unsigned int joyGetPosEx(unsigned int id, JOYINFOEX *info)
     Pedal p;
     if (!info)
         return JOYERR_PARMS;
-    if (id != 0 || !read_pedal(&p))
+    if (!read_pedal(id, &p))
         return JOYERR_UNPLUGGED;
     info->dwButtons = p.pressed;
     info->dwButtonNumber = (unsigned int)__builtin_popcount(p.pressed);
