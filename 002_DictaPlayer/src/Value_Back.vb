@@ -14,7 +14,7 @@ Friend Class Value_Back
     ''' Returns the absolute value, so "-2.5" gives 2.5. Empty text, Nothing or anything that fails
     ''' the late-bound comparison gives 0.
     ''' </summary>
-    Public Shared ReadOnly Property [CDouble](ByVal Item_value As Object) As Double
+    Public Shared ReadOnly Property CDouble(ByVal Item_value As Object) As Double
         Get
             Try
                 If Item_value.ToString.Length = 0 Then Return 0.0
@@ -37,22 +37,22 @@ Friend Class Value_Back
     ''' </summary>
     Public Shared ReadOnly Property Zahl_Extract_From_String(ByVal Item_String As String) As String
         Get
-            Dim dummy As String = ""
+            Dim Extracted As String = ""
             For i As Integer = 0 To Item_String.Length - 1
                 If IsNumeric(Item_String.Substring(i, 1)) Then
-                    dummy += Item_String.Substring(i, 1)
+                    Extracted += Item_String.Substring(i, 1)
                 ElseIf Item_String.Substring(i, 1) = "-" Then
-                    dummy += "-"
+                    Extracted += "-"
                 ElseIf Item_String.Substring(i, 1) = "," Then
-                    dummy += ","
+                    Extracted += ","
                 ElseIf Item_String.Substring(i, 1) = "." Then
-                    dummy += "."
+                    Extracted += "."
                 ElseIf Item_String.Substring(i, 1) = "X" Then
-                    dummy += "X"
+                    Extracted += "X"
                 End If
             Next
 
-            Return dummy
+            Return Extracted
         End Get
 
     End Property
@@ -62,7 +62,7 @@ Friend Class Value_Back
     ''' Nothing, empty text, "∞" or non-numeric text give 0. Fractions are rounded by CInt. Numbers
     ''' outside the Integer range throw, since nothing is caught.
     ''' </summary>
-    Public Shared ReadOnly Property [CInteger](ByVal IntegerValue As Object) As Integer
+    Public Shared ReadOnly Property CInteger(ByVal IntegerValue As Object) As Integer
         Get
             If IntegerValue Is Nothing Then Return 0
             If IntegerValue.ToString.Length = 0 Then Return 0
@@ -79,14 +79,14 @@ Friend Class Value_Back
     ''' <summary>
     ''' Zero is stored as DBNull, so a real 0 can never be written through this property.
     ''' </summary>
-    Public Shared ReadOnly Property [CInteger_DBNull](ByVal IntegerValue As Object) As Object
+    Public Shared ReadOnly Property CInteger_DBNull(ByVal IntegerValue As Object) As Object
         Get
             If IntegerValue = Nothing Then Return DBNull.Value
             If IntegerValue.ToString.Length = 0 Then Return DBNull.Value
-            If [Value_Back].[CInteger](IntegerValue) = 0 Then
+            If CInteger(IntegerValue) = 0 Then
                 Return DBNull.Value
             Else
-                Return [Value_Back].[CInteger](IntegerValue)
+                Return CInteger(IntegerValue)
             End If
 
         End Get
@@ -99,7 +99,7 @@ Friend Class Value_Back
     ''' <summary>
     ''' DBNull, Nothing and text that Decimal.TryParse rejects under the current culture all give 0.
     ''' </summary>
-    Public Shared ReadOnly Property [CDecimal](ByVal DecimalValue As Object) As Decimal
+    Public Shared ReadOnly Property CDecimal(ByVal DecimalValue As Object) As Decimal
         Get
             Dim value As Decimal
             If IsDBNull(DecimalValue) Then Return 0.0
@@ -122,7 +122,7 @@ Friend Class Value_Back
     ''' Only Nothing, DBNull and empty text are defaulted to False. Any other text goes to CBool and
     ''' throws unless it is boolean or numeric.
     ''' </summary>
-    Public Shared ReadOnly Property [CBoolean](ByVal _Boolean As Object) As Object
+    Public Shared ReadOnly Property CBoolean(ByVal _Boolean As Object) As Object
         Get
             If _Boolean Is Nothing Then Return False
             If IsDBNull(_Boolean) Then Return False
@@ -136,7 +136,7 @@ Friend Class Value_Back
 #Region "Convert to String"
 
 
-    Public Shared ReadOnly Property [CString](ByVal _String As Object) As Object
+    Public Shared ReadOnly Property CString(ByVal _String As Object) As Object
         Get
             If _String Is Nothing Then Return ""
             If IsDBNull(_String) Then Return ""
@@ -153,7 +153,7 @@ Friend Class Value_Back
     ''' Only 36-character text (the hyphenated form) is parsed. Other input leaves the getter
     ''' without Return, which yields Guid.Empty. Text of 36 characters that is not a GUID throws.
     ''' </summary>
-    Public Shared ReadOnly Property [CUnique](ByVal _GUID As Object) As Guid
+    Public Shared ReadOnly Property CUnique(ByVal _GUID As Object) As Guid
         Get
             If _GUID Is Nothing Then Return Nothing
             If Not IsDBNull(_GUID) And _GUID.ToString.Length = 36 Then
@@ -167,13 +167,13 @@ Friend Class Value_Back
 #Region "Convert to GUID_DBNULL"
 
 
-    Public Shared ReadOnly Property [CUnique_DBNull](ByVal _GUID As Object) As Object
+    Public Shared ReadOnly Property CUnique_DBNull(ByVal _GUID As Object) As Object
         Get
             If _GUID = Nothing Then Return DBNull.Value
             If _GUID.ToString.Length = 0 Then Return DBNull.Value
             ' Guid.Empty, from invalid or blank input, is stored as DBNull.
-            If [Value_Back].[CUnique](_GUID) = Nothing Then Return DBNull.Value
-            Return [Value_Back].[CUnique](_GUID)
+            If CUnique(_GUID) = Nothing Then Return DBNull.Value
+            Return CUnique(_GUID)
 
         End Get
     End Property
@@ -187,23 +187,23 @@ Friend Class Value_Back
     ''' 'System.Guid'),Convert(b, 'System.Guid')". Items are inserted exactly as given, without
     ''' trimming or quoting.
     ''' </summary>
-    Public Shared ReadOnly Property [CDataviewFilterGUID](ByVal _GUIDs As String) As Object
+    Public Shared ReadOnly Property CDataviewFilterGUID(ByVal _GUIDs As String) As Object
         Get
-            Dim COminata As String = ""
+            Dim Filter As String = ""
             If Not _GUIDs Is Nothing Then
-                If _GUIDs.ToArray.Length > 0 Then
+                If _GUIDs.Length > 0 Then
                     For Each GuidItem As String In _GUIDs.Split(",")
-                        COminata &= "Convert(" & GuidItem & ", 'System.Guid'),"
+                        Filter &= "Convert(" & GuidItem & ", 'System.Guid'),"
                     Next
                     ' Drops the trailing comma left by the loop.
-                    COminata = COminata.Remove(COminata.Length - 1)
-                Else : COminata = ""
+                    Filter = Filter.Remove(Filter.Length - 1)
+                Else : Filter = ""
                 End If
             Else
-                COminata = ""
+                Filter = ""
             End If
 
-            Return COminata
+            Return Filter
         End Get
     End Property
 #End Region
@@ -214,7 +214,7 @@ Friend Class Value_Back
     ''' <summary>
     ''' Unparsable text returns Nothing, i.e. Date.MinValue. Datestring must not be Nothing.
     ''' </summary>
-    Public Shared ReadOnly Property [CDatum](ByVal Datestring As Object) As Date
+    Public Shared ReadOnly Property CDatum(ByVal Datestring As Object) As Date
         Get
             If Datestring.ToString.Length = 0 Then Return Nothing
             If IsDate(Datestring) Then
@@ -233,7 +233,7 @@ Friend Class Value_Back
     ''' <summary>
     ''' Returns the caller's original object, not a converted Date.
     ''' </summary>
-    Public Shared ReadOnly Property [CDatum_DBNull](ByVal Datestring As Object) As Object
+    Public Shared ReadOnly Property CDatum_DBNull(ByVal Datestring As Object) As Object
         Get
             If Datestring.ToString.Length = 0 Then Return DBNull.Value
             If IsDate(Datestring) Then
@@ -301,8 +301,7 @@ Friend Class Value_Back
     Public Shared Function ByteArrayToStream(inputByte() As Byte) As System.IO.Stream
         If inputByte Is Nothing Then Return Nothing
         ' The stream is backed by the given array, so later changes to the array show through it.
-        Dim result As New System.IO.MemoryStream(inputByte)
-        Return result
+        Return New System.IO.MemoryStream(inputByte)
     End Function
 
     ''' <summary>
@@ -312,12 +311,10 @@ Friend Class Value_Back
     Public Shared ReadOnly Property CBytesToImage(ByVal _Bytes() As Byte) As System.Drawing.Image
         Get
             Dim _MemoryStream As New System.IO.MemoryStream(_Bytes)
-            Dim _Image As System.Drawing.Image
             Try
                 ' GDI+ needs the source stream open for the image's lifetime, so the stream must
                 ' not be disposed here.
-                _Image = System.Drawing.Image.FromStream(_MemoryStream)
-                Return _Image
+                Return System.Drawing.Image.FromStream(_MemoryStream)
             Catch ex As Exception
                 Return Nothing
             End Try
@@ -450,7 +447,6 @@ Friend Class Value_Back
             strUnit(6) = "EB"
             strUnit(7) = "ZB"
             strUnit(8) = "YB"
-            b = CDbl(b)
             Dim i As Integer
             For i = UBound(strUnit) To 0 Step -1
                 If b >= (1024 ^ i) Then
@@ -474,12 +470,12 @@ Friend Class Value_Back
         End If
     End Function
 
-    Public Shared Function MinutesToTime(min As Single) As String
-        Dim sek As String = min Mod 60
-        Dim std As String = CSng((min - sek) / 60) Mod 60
-        Dim shr As String = CSng((min - sek - (std * 60)) / 3600)
+    Public Shared Function SecondsToTime(seconds As Single) As String
+        Dim sek As String = seconds Mod 60
+        Dim minutes As String = CSng((seconds - sek) / 60) Mod 60
+        Dim hours As String = CSng((seconds - sek - (minutes * 60)) / 3600)
         ' Parts are not zero-padded, so 125 gives "0:2:5".
-        Dim back As String = (shr) & ":" & std & ":" & sek
+        Dim back As String = (hours) & ":" & minutes & ":" & sek
         Return back
     End Function
 End Class

@@ -45,8 +45,8 @@ Public Class ValueBackTests
         Assert.Equal(Date.MinValue, Value_Back.CDatum("kein Datum"))
         Assert.Equal(Date.MinValue, Value_Back.CDatum(""))
         Assert.Equal("#1/2/2024#", Value_Back.SQL_Date(New Date(2024, 1, 2, 13, 5, 0)))
-        Assert.Equal("0:2:5", Value_Back.MinutesToTime(125))
-        Assert.Equal("1:2:5", Value_Back.MinutesToTime(3725))
+        Assert.Equal("0:2:5", Value_Back.SecondsToTime(125))
+        Assert.Equal("1:2:5", Value_Back.SecondsToTime(3725))
     End Sub
 
     <Fact>
