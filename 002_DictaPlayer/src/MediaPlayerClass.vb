@@ -28,13 +28,11 @@ Public Class MediaPlayerClass
   ' Return the short path in 8.3 format.
   Public Function ShortPathName(ByVal Path As String) As String
     Dim fixedSize As Integer = 1024, intReturnCode As Integer
-    Dim sbBuffer As System.Text.StringBuilder = Nothing
-    sbBuffer = New System.Text.StringBuilder(fixedSize)
+    Dim sbBuffer As New System.Text.StringBuilder(fixedSize)
     intReturnCode = GetShortPathName(Path, sbBuffer, fixedSize)
     ' GetShortPathName returns zero on failure, which is turned into an exception here.
     If (intReturnCode <> 0) Then
-      Dim s As String = sbBuffer.ToString
-      Return s
+      Return sbBuffer.ToString
     Else
       Throw New Exception("Failed to return a short path")
     End If
@@ -87,8 +85,7 @@ Public Class MediaPlayerClass
     Dim milliseconds As Integer = 0
     Integer.TryParse(sb.ToString(), milliseconds)
 
-    Dim length As TimeSpan = TimeSpan.FromMilliseconds(milliseconds)
-    Return length
+    Return TimeSpan.FromMilliseconds(milliseconds)
   End Function
 
   ''' <summary>
@@ -104,8 +101,7 @@ Public Class MediaPlayerClass
     Dim milliseconds As Integer = 0
     Integer.TryParse(sb.ToString(), milliseconds)
 
-    Dim length As TimeSpan = TimeSpan.FromMilliseconds(milliseconds)
-    Return length
+    Return TimeSpan.FromMilliseconds(milliseconds)
   End Function
 
 
@@ -196,7 +192,7 @@ Public Class MediaPlayerClass
 
   Public Function IsPlaying() As Boolean
     Dim sb As New StringBuilder(128)
-    _err = mciSendString("status " & _MediaAlias & " mode", sb, 128, 0)
+    _err = mciSendString("status " & _MediaAlias & " mode", sb, sb.Capacity, 0)
     ' Only the exact mode "playing" counts; "paused", "stopped" or an empty buffer after an error
     ' give False.
     If sb.Length = 7 Then
@@ -247,7 +243,7 @@ Public Class MediaPlayerClass
   ' Aktuelle Lautstärke ermitteln 
   Public Function GetVolume() As Integer
     Dim sb As New StringBuilder(128)
-    _err = mciSendString("status " & _MediaAlias & " volume", sb, 128, 0)
+    _err = mciSendString("status " & _MediaAlias & " volume", sb, sb.Capacity, 0)
     ' On failure full volume, 1000, is assumed.
     If _err = 0 Then
       Return CInt(sb.ToString)
@@ -270,7 +266,7 @@ Public Class MediaPlayerClass
 
   Public Function GetLastErrorMessage() As String
     Dim sb As New StringBuilder(128)
-    mciGetErrorString(_err, sb, 128)
+    mciGetErrorString(_err, sb, sb.Capacity)
     Return sb.ToString.Trim
   End Function
 

@@ -12,12 +12,11 @@ Public Class Optionen
 
         ' The stored volume is ten times the slider position, so a setting of 750 shows as 75 on
         ' the 0–100 bar.
-        TRB_Lautstärke.Value = CDbl(My.Settings.Volumen / 10)
+        TRB_Lautstärke.Value = My.Settings.Volumen / 10
         SPE_Forward.Value = My.Settings.JumpForward
         SPE_Back.Value = My.Settings.JumpBack
 
-        Dim deviceList As List(Of Joystick.DeviceInfo)
-        deviceList = Joystick.GetAvailableDevices()
+        Dim deviceList As List(Of Joystick.DeviceInfo) = Joystick.GetAvailableDevices()
         If deviceList.Count > 0 Then
 
             For Each Dev In deviceList
@@ -65,8 +64,7 @@ Public Class Optionen
 
 #Region "JoyTimer"
     Private Sub JoyTimer_Tick(sender As Object, e As EventArgs)
-        Dim st As Joystick.Status = Nothing
-        st = joy.GetCurrentStatus()
+        Dim st As Joystick.Status = joy.GetCurrentStatus()
 
         ' Nothing is Color.Empty here, which returns the label to its default background.
         If st.IsButtonPressed(Joystick.Buttons.Button1) Then LAB_Button1.BackColor = Color.Red Else LAB_Button1.BackColor = Nothing

@@ -6,19 +6,13 @@ Module Parameter
     ''' means the user chose to open the download page.
     ''' </summary>
     Friend Function Update_Check() As Boolean
-        Dim isUpdate As Boolean = False
         Dim Erg As String = ""
 
         Try
             Dim webClient As New System.Net.WebClient
             'Update ermitteln
-            Dim result As String
-
-            result = webClient.DownloadString("https://dicta.galbevik-edv.de/player/dicplayerupdate")
-            Erg = result
-            isUpdate = True
+            Erg = webClient.DownloadString("https://dicta.galbevik-edv.de/player/dicplayerupdate")
         Catch
-            isUpdate = False
         End Try
 
         If Erg.Length > 0 Then
