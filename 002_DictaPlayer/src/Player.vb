@@ -201,20 +201,20 @@ Public Class Player
     ''' logged too.
     ''' </summary>
     Private Function ExecuteMCI(ParamArray Elements() As Object) As String
-        Dim Buffer = StrJoin(Elements, " ")
+        Dim Command = StrJoin(Elements, " ")
         ' The buffer is shared, so its result must be read before the next MCI call.
         Dim Buf = ApiBuf.Singleton
 
         Try
 
-            Dim Indicator = mciSendString(Buffer, Buf.ToApi, Buf.Length, Me.Handle)
-            If Indicator = 0 Then Return Buf.Result
+            Dim ErrorCode = mciSendString(Command, Buf.ToApi, Buf.Length, Me.Handle)
+            If ErrorCode = 0 Then Return Buf.Result
 
-            mciGetErrorString(Indicator, Buf.ToApi, Buf.Length)
-            Throw XException.Sender(Me)("Fehler mit folgendem Command:\n'", Buffer, "'\nFehler ", Indicator, ": ", Buf.Result)
+            mciGetErrorString(ErrorCode, Buf.ToApi, Buf.Length)
+            Throw XException.Sender(Me)("Fehler mit folgendem Command:\n'", Command, "'\nFehler ", ErrorCode, ": ", Buf.Result)
 
         Finally
-            DBG("Command: ", Buffer, vbTab, vbTab, "Result: ", Buf.Result)
+            DBG("Command: ", Command, vbTab, vbTab, "Result: ", Buf.Result)
         End Try
     End Function
 
