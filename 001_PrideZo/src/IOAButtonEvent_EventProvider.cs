@@ -9,7 +9,6 @@ namespace PrideZo
 
     internal sealed partial class IOAButtonEvent_EventProvider : IOAButtonEvent_Event, IDisposable 
     {
-        // Methods
         private void Init()
         {
             // Runs on the first subscription, and again after the last one is removed and the
@@ -18,7 +17,7 @@ namespace PrideZo
             IConnectionPoint connectionPoint = null;
             Guid sourceIID = new Guid(new byte[] { 0x57, 0x4e, 0xc6, 90, 0x34, 0x4d, 0xbd, 0x42, 0xbb, 0xec, 0xcd, 0xb0, 0x7e, 0x48, 0xf9, 0xf6 });
             this.m_ConnectionPointContainer.FindConnectionPoint(ref sourceIID, out connectionPoint);
-            this.m_ConnectionPoint = (IConnectionPoint)connectionPoint;
+            this.m_ConnectionPoint = connectionPoint;
             this.m_aEventSinkHelpers = new ArrayList();
         }
 

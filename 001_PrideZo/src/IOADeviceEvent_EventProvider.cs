@@ -9,7 +9,6 @@ namespace PrideZo
 
     internal sealed partial class IOADeviceEvent_EventProvider : IOADeviceEvent_Event, IDisposable 
     {
-        // Methods
         private void Init()
         {
             // Runs lazily on the first add, and again after the last sink is removed. It finds the
@@ -17,7 +16,7 @@ namespace PrideZo
             IConnectionPoint connectionPoint = null;
             Guid sourceIID = new Guid(new byte[] { 56, 0x92, 0x7b, 0x79, 60, 4, 0x33, 0x45, 0xa3, 0x93, 0, 0xc3, 0xd9, 0x5b, 0xd9, 0xc9 });
             this.m_ConnectionPointContainer.FindConnectionPoint(ref sourceIID, out connectionPoint);
-            this.m_ConnectionPoint = (IConnectionPoint)connectionPoint;
+            this.m_ConnectionPoint = connectionPoint;
             this.m_aEventSinkHelpers = new ArrayList();
         }
 
